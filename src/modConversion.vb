@@ -110,7 +110,8 @@ Module modConversion
         Dim sTmp As String
         If 2 * Offset + 8 <= Len(s) Then
             sTmp = Mid(s, 2 * Offset + 1, 8)
-            tmp = CInt("&H" & sTmp)
+            tmp = Convert.ToInt32(sTmp, 16)
+            SingleFromArray = BitConverter.ToSingle(BitConverter.GetBytes(tmp), 0)
         Else
             SingleFromArray = 0
         End If
@@ -307,6 +308,73 @@ L0:
             tmp &= sIn.Substring(i, 2) & " "
         Next
         Return tmp
+    End Function
+
+    ''' <summary>
+    ''' Bytes that a value of this type takes in the process data.
+    ''' </summary>
+    Public Function DataTypeSize(ByVal eTyp As CInOutput.DataType) As Integer
+        Select Case eTyp
+            Case CInOutput.DataType.dtWord, CInOutput.DataType.dtInteger, CInOutput.DataType.dtHex2Byte
+                Return 2
+            Case CInOutput.DataType.dtReal, CInOutput.DataType.dtHex4Byte
+                Return 4
+        End Select
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' The value of one input or output, decoded by its type at its byte offset in s.
+    ''' </summary>
+    Public Function InOutputFromArray(ByVal s As String, ByVal oItem As CInOutput) As String
+        Select Case oItem.Typ
+            Case CInOutput.DataType.dtBit
+                Return IIf(BitFromArray(s, oItem.Offset, oItem.Bit), "1", "0")
+            Case CInOutput.DataType.dtByte
+                Return ByteFromArray(s, oItem.Offset).ToString
+            Case CInOutput.DataType.dtWord
+                Return WordFromArray(s, oItem.Offset).ToString
+            Case CInOutput.DataType.dtInteger
+                Return IntegerFromArray(s, oItem.Offset).ToString
+            Case CInOutput.DataType.dtReal
+                Return SingleFromArray(s, oItem.Offset).ToString
+            Case CInOutput.DataType.dtHex1Byte
+                Return HexString(ByteFromArray(s, oItem.Offset), 2)
+            Case CInOutput.DataType.dtHex2Byte
+                Return HexString(WordFromArray(s, oItem.Offset), 4)
+        End Select
+        Return HexString(LongFromArray(s, oItem.Offset) And &HFFFFFFFFL, 8)
+    End Function
+
+    ''' <summary>
+    ''' s with the value of one output encoded by its type at its byte offset. A value that does
+    ''' not convert to the type leaves s as it is.
+    ''' </summary>
+    Public Function InOutputToArray(ByVal s As String, ByVal oItem As CInOutput) As String
+        Dim sValue As String = Trim(oItem.Wert)
+        Try
+            Select Case oItem.Typ
+                Case CInOutput.DataType.dtBit
+                    Return BitToArray(s, oItem.Offset, oItem.Bit, CBool(sValue))
+                Case CInOutput.DataType.dtByte
+                    Return ByteToArray(s, oItem.Offset, CByte(sValue))
+                Case CInOutput.DataType.dtWord
+                    Return WordToArray(s, oItem.Offset, CUShort(sValue))
+                Case CInOutput.DataType.dtInteger
+                    Return IntegerToArray(s, oItem.Offset, CShort(sValue))
+                Case CInOutput.DataType.dtReal
+                    Dim iBits As Integer = BitConverter.ToInt32(BitConverter.GetBytes(CSng(sValue)), 0)
+                    Return Left(s, 2 * oItem.Offset) & HexString(iBits And &HFFFFFFFFL, 8) & Mid(s, 2 * oItem.Offset + 9)
+                Case CInOutput.DataType.dtHex1Byte
+                    Return ByteToArray(s, oItem.Offset, CByte("&H" & sValue))
+                Case CInOutput.DataType.dtHex2Byte
+                    Return WordToArray(s, oItem.Offset, CUShort("&H" & sValue))
+                Case CInOutput.DataType.dtHex4Byte
+                    Return Left(s, 2 * oItem.Offset) & HexString(CLng("&H" & sValue) And &HFFFFFFFFL, 8) & Mid(s, 2 * oItem.Offset + 9)
+            End Select
+        Catch ex As Exception
+        End Try
+        Return s
     End Function
 
 End Module
