@@ -5,12 +5,12 @@ Module Files
     ''' <summary>
     ''' Drive is only assigned when one is found and otherwise keeps the caller's value.
     ''' "C:\dir\a.b.txt" gives path "C:\dir", File "a.b", Extension "txt" and Drive "C:".
-    ''' "\\srv\share\x.txt" gives Drive "\\srv".
+    ''' "\\srv\share\x.txt" gives Drive "\\srv". "/" separates too: "/home/a.b.txt" gives path "/home".
     ''' </summary>
     Public Sub SplitPath(ByVal FullPath As String, Optional ByRef Drive As String = "", Optional ByRef path As String = "", Optional ByRef FileName As String = "", Optional ByRef File As String = "", Optional ByRef Extension As String = "")
         Dim tmp As Integer
 
-        tmp = InStrRev(FullPath, "\")
+        tmp = Math.Max(InStrRev(FullPath, "\"), InStrRev(FullPath, "/"))
         If tmp > 0 Then
             ' File is available
             If Left(FullPath, 2) = "\\" And tmp = 2 Then

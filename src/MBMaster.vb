@@ -90,8 +90,12 @@ Public Class MBMaster
 
     Public Sub New(ByVal sComPort As String, ByVal i32BaudRate As Integer, ByVal eParity As Parity, ByVal eStopBits As StopBits, ByVal u16TimeOut As UShort)
         MyBase.New(sComPort, i32BaudRate, eParity, eStopBits)
-        ' Modbus frames are binary and contain zero bytes, which must not be dropped.
-        Me.DiscardNull = False
+        ' Modbus frames are binary and contain zero bytes, which must not be dropped. Mono never
+        ' drops them and has no setter for this.
+        Try
+            Me.DiscardNull = False
+        Catch ex As NotImplementedException
+        End Try
         m_iTimeOut = u16TimeOut
     End Sub
 

@@ -47,7 +47,11 @@ Module MyRegistry
             Dim sid As String = Environment.UserDomainName & "\" & Environment.UserName
             Dim unRegSec As New RegistrySecurity()
             ' InheritanceFlags.None means subkeys created later do not receive this rule.
-            unRegSec.AddAccessRule(New RegistryAccessRule(sid, RegistryRights.QueryValues Or RegistryRights.SetValue Or RegistryRights.CreateSubKey Or RegistryRights.EnumerateSubKeys Or RegistryRights.Notify Or RegistryRights.Delete Or RegistryRights.ReadPermissions Or RegistryRights.ChangePermissions, InheritanceFlags.None, PropagationFlags.None, AccessControlType.Allow))
+            ' Mono maps no Windows account, and its registry takes the key without the rule.
+            Try
+                unRegSec.AddAccessRule(New RegistryAccessRule(sid, RegistryRights.QueryValues Or RegistryRights.SetValue Or RegistryRights.CreateSubKey Or RegistryRights.EnumerateSubKeys Or RegistryRights.Notify Or RegistryRights.Delete Or RegistryRights.ReadPermissions Or RegistryRights.ChangePermissions, InheritanceFlags.None, PropagationFlags.None, AccessControlType.Allow))
+            Catch ex As System.Security.Principal.IdentityNotMappedException
+            End Try
             Try
                 rkey = Registry.CurrentUser.CreateSubKey(RegPath, RegistryKeyPermissionCheck.Default, unRegSec)
             Catch ex As Exception

@@ -82,9 +82,9 @@ Public Class frmMain
 TryAgain:
         Dim OFD As New OpenFileDialog()
         Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-        ' Drops the last path segment, so a path ending in \A\B\C becomes …\A\B. The Slaves
-        ' folder is looked for beside it.
-        sDir = sDir.Remove(sDir.LastIndexOf("\"))
+        ' Drops the last path segment, so a path ending in \A\B\C becomes …\A\B (/A/B/C becomes
+        ' …/A/B under Mono). The Slaves folder is looked for beside it.
+        sDir = Path.GetDirectoryName(sDir)
         OFD.InitialDirectory = sDir + "\Slaves"
         OFD.Filter = "Slavedefinition (*.PSX/*.PSY)|*.PSX;*.PSY"
         If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -159,7 +159,7 @@ TryAgain:
     Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click, SaveAsToolStripButton.Click
         Dim SFD As New SaveFileDialog
         Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-        sDir = sDir.Remove(sDir.LastIndexOf("\"))
+        sDir = Path.GetDirectoryName(sDir)
         SFD.InitialDirectory = sDir + "\Slaves"
         ' Nothing when no child is open, and then neither type test matches.
         Dim ActMDIChild As Form = Me.ActiveMdiChild
@@ -220,7 +220,7 @@ TryAgain:
     Private Sub WorkspaceSaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WorkspaceSaveAsToolStripMenuItem.Click
         Dim SFD As New SaveFileDialog
         Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-        sDir = sDir.Remove(sDir.LastIndexOf("\"))
+        sDir = Path.GetDirectoryName(sDir)
         SFD.InitialDirectory = sDir + "\Slaves"
         SFD.Filter = "PTM Arbeitsplatzdatei (*.PWX)|*.PWX"
         If SFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -243,7 +243,7 @@ TryAgain:
     Private Sub OpenWorkspaceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenWorkspaceToolStripMenuItem.Click
         Dim OFD As New OpenFileDialog()
         Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-        sDir = sDir.Remove(sDir.LastIndexOf("\"))
+        sDir = Path.GetDirectoryName(sDir)
         OFD.InitialDirectory = sDir + "\Slaves"
         OFD.Filter = "PTM Arbeitsplatzdatei (*.PWX)|*.PWX"
         If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -286,7 +286,7 @@ TryAgain:
                 oEntry.m_Filename = sBaseName & "_Slave" & iCount.ToString("00") & ".PSX"
                 ' Stops at the first slave that cannot be saved, and no workspace file is
                 ' written then. Slave files saved before that point are left on disk.
-                If Not oSlave.SaveAsXMLFile(oEntry.m_Filename) Then Return bRet
+                If Not oSlave.SaveAsXMLFile(Path.Combine(sDir, oEntry.m_Filename)) Then Return bRet
                 oEntry.m_WindowState = oSlave.WindowState
                 oEntry.m_Left = oSlave.Left
                 oEntry.m_Top = oSlave.Top
@@ -299,7 +299,7 @@ TryAgain:
                 Dim oMBSlave As frmModBusSlave = oChildFrm
                 Dim oEntry As New WorkspaceEntry
                 oEntry.m_Filename = sBaseName & "_Slave" & iCount.ToString("00") & ".PSY"
-                If Not oMBSlave.SaveAsXMLFile(oEntry.m_Filename) Then Return bRet
+                If Not oMBSlave.SaveAsXMLFile(Path.Combine(sDir, oEntry.m_Filename)) Then Return bRet
                 oEntry.m_WindowState = oMBSlave.WindowState
                 oEntry.m_Left = oMBSlave.Left
                 oEntry.m_Top = oMBSlave.Top
