@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Xml.Serialization
-
 ''' <summary>
 ''' What the Modbus and the Profibus slave windows share: their tables of inputs and outputs and
 ''' their slave files.
@@ -85,8 +82,8 @@ Module SlaveForms
     End Function
 
     Public Function LoadSlaveFile(Of T)(ByVal sFileName As String) As T
-        Dim xs As New XmlSerializer(GetType(T))
-        Using sr As New StreamReader(sFileName)
+        Dim xs As New Xml.Serialization.XmlSerializer(GetType(T))
+        Using sr As New IO.StreamReader(sFileName)
             Return CType(xs.Deserialize(sr), T)
         End Using
     End Function
@@ -96,8 +93,8 @@ Module SlaveForms
     ''' </summary>
     Public Function SaveSlaveFile(Of T)(ByVal sFileName As String, ByVal oFile As T) As Boolean
         Try
-            Dim xs As New XmlSerializer(GetType(T))
-            Using sw As New StreamWriter(sFileName)
+            Dim xs As New Xml.Serialization.XmlSerializer(GetType(T))
+            Using sw As New IO.StreamWriter(sFileName)
                 xs.Serialize(sw, oFile)
             End Using
         Catch ex As Exception
