@@ -86,6 +86,8 @@ Friend Class DialogWatcher
     Private Sub m_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
             If oForm.Modal AndAlso oForm.Visible AndAlso m_Handled.Add(oForm) Then
+                ' A dialog that is shown again is answered again.
+                AddHandler oForm.VisibleChanged, Sub() m_Handled.Remove(oForm)
                 If oForm.GetType.Name = "MessageBoxForm" Then
                     Messages.Add(CStr(oForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)))
                     oForm.DialogResult = MessageAnswer
