@@ -99,6 +99,34 @@ Public Class MBMaster
         m_iTimeOut = u16TimeOut
     End Sub
 
+    ''' <summary>
+    ''' Mono's SerialPort never raises DataReceived: there this timer hands arriving bytes to its
+    ''' handler while the port is open.
+    ''' </summary>
+    Private m_timPoll As System.Threading.Timer
+
+    Public Shadows Sub Open()
+        MyBase.Open()
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            m_timPoll = New System.Threading.Timer(AddressOf PollCallback, Nothing, 20, 20)
+        End If
+    End Sub
+
+    Public Shadows Sub Close()
+        If m_timPoll IsNot Nothing Then
+            m_timPoll.Dispose()
+            m_timPoll = Nothing
+        End If
+        MyBase.Close()
+    End Sub
+
+    Private Sub PollCallback(ByVal stateInfo As Object)
+        Try
+            If IsOpen AndAlso BytesToRead > 0 Then MBMaster_DataReceived(Me, Nothing)
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Public Sub SetRetries(ByVal iRetries As Integer)
         ' Clamped to 0 through 10. Out-of-range values are corrected rather than rejected.
         If iRetries < 0 Then iRetries = 0
