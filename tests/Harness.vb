@@ -94,7 +94,8 @@ Friend Class DialogWatcher
                 Else
                     Dialogs.Add(oForm)
                     If m_Handler IsNot Nothing Then
-                        m_Handler(oForm)
+                        ' Run outside this tick, so that the timer answers the dialogs it opens.
+                        oForm.BeginInvoke(New Action(Sub() m_Handler(oForm)))
                     Else
                         oForm.DialogResult = DialogResult.Cancel
                     End If

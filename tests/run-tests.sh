@@ -11,4 +11,4 @@ bash stubs/modbus-device.sh start
 trap 'bash stubs/modbus-device.sh stop' EXIT
 home=$(mktemp -d)
 HOME=$home MONO_IOMAP=all LD_PRELOAD="$top/stubs/ptyioctl.so" PATH="$top/stubs:$PATH" \
-    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$out/PTMApp.Tests.dll" -parallel none -noshadow
+    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$out/PTMApp.Tests.dll" -parallel none -noshadow "$@"
