@@ -202,4 +202,14 @@ Public Class MainWindowTests
         Assert.Equal({"C:\dir", "a", "PSX"}, {sDir, sFile, sExt})
     End Sub
 
+    <Fact>
+    Public Sub InOutputCollection_SerializesAndDeserializes()
+        Dim oList As New InOutputCollection
+        oList.Add(New CInOutput With {.TagName = "flow", .Typ = CInOutput.DataType.dtHex2Byte, .Offset = 6, .Bit = 0, .Wert = "BEEF"})
+        Dim sFile As String = Path.Combine(TempFolder, "io.xml")
+        InOutputCollection.SerializeObject(sFile, oList)
+        Dim oItem As CInOutput = InOutputCollection.DeserializeObject(sFile)(0)
+        Assert.Equal({"flow", "dtHex2Byte", "6", "BEEF"}, {oItem.TagName, oItem.Typ.ToString, oItem.Offset.ToString, oItem.Wert})
+    End Sub
+
 End Class
