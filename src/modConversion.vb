@@ -343,7 +343,8 @@ L0:
             Case CInOutput.DataType.dtHex2Byte
                 Return HexString(WordFromArray(s, oItem.Offset), 4)
         End Select
-        Return HexString(LongFromArray(s, oItem.Offset) And &HFFFFFFFFL, 8)
+        If 2 * oItem.Offset + 8 <= Len(s) Then Return UCase(Mid(s, 2 * oItem.Offset + 1, 8))
+        Return "00000000"
     End Function
 
     ''' <summary>

@@ -58,10 +58,10 @@ Public Class ModbusTests
         oSlave.dgvInputs.Rows.Add("real", "dtReal", 6, 0, "")
         oSlave.dgvInputs.Rows.Add("hex1", "dtHex1Byte", 1, 0, "")
         oSlave.dgvInputs.Rows.Add("hex2", "dtHex2Byte", 2, 0, "")
-        oSlave.dgvInputs.Rows.Add("hex4", "dtHex4Byte", 6, 0, "")
+        oSlave.dgvInputs.Rows.Add("hex4", "dtHex4Byte", 4, 0, "")
         oSlave.DataChange("02FF1234FFFE3FC00000")
         Dim aValues = SlaveForms.TableToList(oSlave.dgvInputs).Cast(Of CInOutput).Select(Function(o) o.Wert)
-        Assert.Equal({"1", "255", "4660", "-2", (1.5!).ToString, "FF", "1234", "3FC00000"}, aValues)
+        Assert.Equal({"1", "255", "4660", "-2", (1.5!).ToString, "FF", "1234", "FFFE3FC0"}, aValues)
     End Sub
 
     <Fact>
