@@ -56,7 +56,7 @@ Public Class frmModBusSlave
         m_bConnected = True
         cmdConnect.Enabled = False
         cmdDisconnect.Enabled = True
-        If dgvOutputs.Rows.Count > 1 Then UpdateOutputs()
+        If SlaveForms.TableToList(dgvOutputs).Count > 0 Then UpdateOutputs()
         Return True
     End Function
 
