@@ -147,7 +147,7 @@ Public Class MBMaster
 
         Do
             If BytesToRead > 0 Then Return True
-            Application.DoEvents()
+            If Application.MessageLoop Then Application.DoEvents()
         Loop Until Now >= dtTimeOut
 
         Return False
@@ -266,9 +266,10 @@ L1:
                 End If
             End If
 
-            ' UI messages keep being processed during the busy wait, so event handlers can run
-            ' before this call returns.
-            Application.DoEvents()
+            ' On a thread that runs a message loop, its messages keep being processed during the
+            ' busy wait, so event handlers can run before this call returns. Other threads, such
+            ' as the poller's, pump nothing: under Mono that would take the UI thread's events.
+            If Application.MessageLoop Then Application.DoEvents()
         Loop
     End Function
 

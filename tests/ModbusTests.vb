@@ -96,6 +96,46 @@ Public Class ModbusTests
     End Sub
 
     <Fact>
+    Public Sub Online_WithASlaveThatNeverAnswers_KeepsTheProgramUsable()
+        ' The program runs in a domain of its own, with a display connection of its own, so that
+        ' a hang fails this test instead of stopping the test run.
+        Dim oDomain As AppDomain = AppDomain.CreateDomain("Program", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Dim oProgram As New Threading.Thread(Sub() oDomain.DoCallBack(AddressOf GoOnlineWithASilentSlave))
+        oProgram.IsBackground = True
+        oProgram.Start()
+        Assert.True(oProgram.Join(60000), "The program froze while online.")
+        Assert.Equal({"1", "4660", "True", "NOT CONNECTED", "True"}, oDomain.GetData("Seen"))
+        AppDomain.Unload(oDomain)
+    End Sub
+
+    ''' <summary>
+    ''' Slave 17 never answers, slave 1 does. Records the About dialogs opened while online, the
+    ''' value read from slave 1, whether the log of slave 17 grew past 40 lines with its timeouts,
+    ''' and the state and the master after Disconnect.
+    ''' </summary>
+    Private Shared Sub GoOnlineWithASilentSlave()
+        Dim oMain As frmMain = StartMain()
+        oMain.NewModbusToolStripMenuItem.PerformClick()
+        Dim oAnswering As frmModBusSlave = oMain.MdiChildren.OfType(Of frmModBusSlave).Last
+        oAnswering.txtSlaveAddr.Text = "1"
+        oAnswering.dgvOutputs.Rows.Add("setpoint", "dtWord", 0, 0, "4660")
+        oAnswering.dgvInputs.Rows.Add("actual", "dtWord", 0, 0, "")
+        oMain.NewModbusToolStripMenuItem.PerformClick()
+        Dim oSilent As frmModBusSlave = oMain.MdiChildren.OfType(Of frmModBusSlave).Last
+        oSilent.txtSlaveAddr.Text = "17"
+        oSilent.cmdConnect.PerformClick()
+        Dim bLogGrew As Boolean = Pump(Function() oSilent.rtbInputLog.Lines.Length > 40 And oSilent.rtbInputLog.Text.Contains("Timeout!"), 30000)
+        Dim iAbout As Integer
+        Using oDialogs As New DialogWatcher(Sub(oForm) oForm.Close())
+            oMain.AboutToolStripMenuItem.PerformClick()
+            iAbout = oDialogs.Dialogs.Count
+        End Using
+        oSilent.cmdDisconnect.PerformClick()
+        AppDomain.CurrentDomain.SetData("Seen", {iAbout.ToString, CStr(oAnswering.dgvInputs.Rows(0).Cells(4).Value), bLogGrew.ToString, oSilent.txtState.Text, (oMain.ModBusMaster Is Nothing).ToString})
+        CloseMain(oMain)
+    End Sub
+
+    <Fact>
     Public Sub Online_WithAPortThatCannotOpen_SaysInvalidComPort()
         MyRegistry.RegWriteValue("ModbusSerialPort", "/dev/ttyUSB99")
         NewSlave("1")

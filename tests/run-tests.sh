@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Builds the program and its tests and runs them under Mono in a display from Xvfb, with the
 # Modbus device stand-in running and a HOME of their own (Mono keeps the registry there).
+# Mono is ended after 15 minutes, should a hang of the program keep it from exiting.
 set -eu
 top=$(cd "$(dirname "$0")/.." && pwd)
 cd "$top"
@@ -11,4 +12,4 @@ bash stubs/modbus-device.sh start
 trap 'bash stubs/modbus-device.sh stop' EXIT
 home=$(mktemp -d)
 HOME=$home MONO_IOMAP=all LD_PRELOAD="$top/stubs/ptyioctl.so" PATH="$top/stubs:$PATH" \
-    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$out/PTMApp.Tests.dll" -parallel none -noshadow "$@"
+    xvfb-run -a -s "-screen 0 1280x1024x24" timeout 900 mono "$out/xunit.console.exe" "$out/PTMApp.Tests.dll" -parallel none -noshadow -noappdomain "$@"
