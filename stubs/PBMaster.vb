@@ -1,7 +1,9 @@
 ' Stand-in for the Profibus DP master drivers (a Siemens SimaticNet CP and a Softing card, used
 ' through their COM type libraries), which are not on this machine. Both masters share one plain
 ' simulation of a bus: slaves that are added echo the outputs written to them as their inputs
-' while the master operates. The licence check always refuses.
+' while the master operates. The licence check always refuses, and a master that is not behind it
+' does not initialise: Profibus online and the live list stop at the licence. Only a test's own
+' call of StartBehindLicenceCheck puts a master behind it.
 
 Namespace PTMINTERFACESLib
 
@@ -42,6 +44,7 @@ Namespace PTMINTERFACESLib
         Public Const ERR_NOT_INITIALIZED As Integer = 1
         Public Const ERR_INVALID_ADDRESS As Integer = 2
         Public Const ERR_SLAVE_NOT_ADDED As Integer = 3
+        Public Const ERR_NO_LICENCE As Integer = 4
 
         Private Class SimSlave
             Public Parameter As String
@@ -50,6 +53,7 @@ Namespace PTMINTERFACESLib
         End Class
 
         Private m_bInitialized As Boolean
+        Private m_bBehindLicenceCheck As Boolean
         Private m_bOperating As Boolean
         Private m_iWatchdog As Integer
         Private m_sFDLParameter As String = ""
@@ -67,7 +71,16 @@ Namespace PTMINTERFACESLib
             End Set
         End Property
 
+        ''' <summary>
+        ''' For tests only, the program never calls it: lets this master initialise as if its
+        ''' licence had been accepted.
+        ''' </summary>
+        Public Sub StartBehindLicenceCheck()
+            m_bBehindLicenceCheck = True
+        End Sub
+
         Public Function Initialize(ByVal bstrPort As String) As Integer Implements IPBMasterInterface.Initialize
+            If Not m_bBehindLicenceCheck Then Return ERR_NO_LICENCE
             m_bInitialized = True
             Return 0
         End Function
@@ -119,6 +132,8 @@ Namespace PTMINTERFACESLib
                     Return "Slave address outside 0 to 125"
                 Case ERR_SLAVE_NOT_ADDED
                     Return "Slave not added"
+                Case ERR_NO_LICENCE
+                    Return "No valid licence"
             End Select
             Return "Unknown error"
         End Function

@@ -31,10 +31,13 @@ Public Class ProfibusTests
     End Function
 
     ''' <summary>
-    ''' What InitializeProfiBusHW leaves behind its licence step.
+    ''' The master that InitializeProfiBusHW sets up once its licence is accepted, which the
+    ''' stand-in never does: only this test's call puts it behind the licence check.
     ''' </summary>
     Private Sub HandMaster()
-        m_oMain.oProfiBusMaster = New SISDKWrapperLib.SISDKMaster
+        Dim oMaster As New SISDKWrapperLib.SISDKMaster
+        oMaster.StartBehindLicenceCheck()
+        m_oMain.oProfiBusMaster = oMaster
         m_oMain.oProfiBusMaster.SetFDLParameter("2;3;100;11;60;0;1;50000;1;126;1;")
         Assert.Equal(0, m_oMain.oProfiBusMaster.Initialize("0"))
     End Sub
@@ -110,12 +113,14 @@ Public Class ProfibusTests
                                                 oLicense.txtSerial.Text = "42"
                                                 If iShown = 1 Then oLicense.OK.PerformClick() Else oLicense.Cancel.PerformClick()
                                             End Sub)
-            Assert.True(m_oMain.InitializeProfiBusHW())
-            Assert.Equal({"Without valid licence data the Profibus master can't be used."}, oDialogs.Messages)
+            Assert.False(m_oMain.InitializeProfiBusHW())
+            Assert.Equal({"Without valid licence data the Profibus master can't be used.", "The Profibus master could not be initialised." & vbCrLf & "Error code: 0x00000004" & vbCrLf & "No valid licence"}, oDialogs.Messages)
         End Using
         Assert.Equal(2, iShown)
         Assert.Equal("<license><name>Tester</name><serial>42</serial><key></key></license>", File.ReadAllText(sLicenseFile))
         Assert.Equal(2, m_oMain.ActPBMaster)
+        Assert.Null(m_oMain.oProfiBusMaster)
+        Assert.Equal("Profibus:NOT CONNECTED", m_oMain.StatusStrip.Items(0).Text)
     End Sub
 
 End Class
