@@ -1,7 +1,9 @@
 #!/usr/bin/env bash
 # Builds the program and its tests and runs them under Mono in a display from Xvfb, with the
 # Modbus device stand-in running and a HOME of their own (Mono keeps the registry there).
-# Mono is ended after 15 minutes, should a hang of the program keep it from exiting.
+# The tests run in the runner's own domain (-noappdomain), so that a program left hanging in a
+# domain of a test's own does not keep the runner from its summary; Mono is ended after 15
+# minutes, should such a hang keep it from exiting.
 set -eu
 top=$(cd "$(dirname "$0")/.." && pwd)
 cd "$top"
