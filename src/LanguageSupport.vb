@@ -64,8 +64,9 @@ Module LanguageSupport
                 'Get language text
                 Languages(iLangIndex).text = g_dmNodes.Current.ToString
                 'Default SubLaguage ID
-                Languages(iLangIndex).dimid = CONST_DIMID_DEFAULT
-                Integer.TryParse(g_dmNodes.Current.GetAttribute("dimid", ""), Languages(iLangIndex).dimid)
+                If Not Integer.TryParse(g_dmNodes.Current.GetAttribute("dimid", ""), Languages(iLangIndex).dimid) Then
+                    Languages(iLangIndex).dimid = CONST_DIMID_DEFAULT
+                End If
             Next
 
         Catch ex As Exception
@@ -217,11 +218,10 @@ Module LanguageSupport
                             If Not .Items.Item(iIndex).Tag Is Nothing Then
                                 .Items.Item(iIndex).Text = GetNLSString(.Items.Item(iIndex).Tag.ToString)
                             End If
-                            ' Top-level items are assigned to a ToolStripMenuItem variable, so
-                            ' each one must be of that type. They are handled here rather than
-                            ' through the ToolStripMenuItem case.
-                            Dim oItem As ToolStripMenuItem = .Items.Item(iIndex)
-                            If oItem.DropDownItems.Count > 0 Then
+                            ' Top-level menu items are handled here rather than through the
+                            ' ToolStripMenuItem case. Other top-level items have no drop-down.
+                            Dim oItem As ToolStripMenuItem = TryCast(.Items.Item(iIndex), ToolStripMenuItem)
+                            If oItem IsNot Nothing AndAlso oItem.DropDownItems.Count > 0 Then
                                 For iSubIndex = 0 To oItem.DropDownItems.Count - 1
                                     TranslateControl(oItem.DropDownItems.Item(iSubIndex), valTooltip)
                                 Next

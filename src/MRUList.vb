@@ -256,11 +256,10 @@ Public Class MruList
         ' cut_start : length end of string after short
         cut_start = Math.Round(mruMaxLen * 0.75, 0)
 
-        'cut_len : length of cut_item string after short
-        Dim cut_len As Integer = mruValue.Length - cut_start
+        'cut_len : length of the part that is cut out between head and tail
+        Dim cut_len As Integer = mruValue.Length - cut_start - cut_index
 
-        ' Only paths longer than cut_start are cut. This also guarantees the path is long enough
-        ' for Substring(0, cut_index).
+        ' Only paths longer than cut_index + cut_start are cut, so head and tail never overlap.
         If cut_len > 0 Then
             'tail of string
             tail_part = mruValue.Substring(mruValue.Length - cut_start)

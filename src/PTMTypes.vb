@@ -107,7 +107,7 @@ Public Class InOutputCollection
     Public Overridable Function Add(ByVal value As CInOutput) As Integer
         ' XmlSerializer rebuilds a CollectionBase subclass through this typed Add and the
         ' Integer indexer. Their parameter type decides the XML element type.
-        List.Add(value)
+        Return List.Add(value)
     End Function
 
     ' Zugriff auf eine Listenelemente
@@ -134,9 +134,9 @@ Public Class InOutputCollection
             Dim xs As New XmlSerializer(GetType(InOutputCollection), ExtraTypes) ' Change it with your own
             ' This StreamWriter constructor creates the file or overwrites an existing one,
             ' writing UTF-8.
-            Dim writer As New StreamWriter(filename)
-            xs.Serialize(writer, col)
-            writer.Close()
+            Using writer As New StreamWriter(filename)
+                xs.Serialize(writer, col)
+            End Using
         Catch ex As InvalidOperationException
             Throw New Exception("Check class cItem, all derived classes must be listed with the [ XmlInclude(GetType(derrivedClass)) ] attribute!")
         End Try
@@ -148,9 +148,9 @@ Public Class InOutputCollection
     Public Shared Sub SerializeObject(ByVal filename As String, ByVal col As InOutputCollection)
         Try
             Dim xs As New XmlSerializer(GetType(InOutputCollection)) ' Change it with your own
-            Dim writer As New StreamWriter(filename)
-            xs.Serialize(writer, col)
-            writer.Close()
+            Using writer As New StreamWriter(filename)
+                xs.Serialize(writer, col)
+            End Using
         Catch ex As InvalidOperationException
             Throw New Exception("Check class cItem, all derived classes must be listed with the [ XmlInclude(GetType(derrivedClass)) ] attribute!")
         End Try
@@ -159,13 +159,13 @@ Public Class InOutputCollection
     ' Ab hier ist alle für der Serialisierung zugeschnitten
     Public Shared Function DeserializeObject(ByVal filename As String, ByVal ExtraTypes() As System.Type) As InOutputCollection ' Item austauschen gegen ihres
         Try
-            ' With only a FileMode given, the stream asks for read-write access. A missing or
-            ' read-only file throws, and the exception is passed on to the caller.
-            Dim fs As New FileStream(filename, FileMode.Open)
-            Dim xs As New XmlSerializer(GetType(InOutputCollection), ExtraTypes) ' Change it with your own
-            Dim o As InOutputCollection = CType(xs.Deserialize(fs), InOutputCollection)
-            fs.Close()
-            Return o
+            ' The file is opened for reading only. A missing file throws, and the exception is
+            ' passed on to the caller.
+            Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+                Dim xs As New XmlSerializer(GetType(InOutputCollection), ExtraTypes) ' Change it with your own
+                Dim o As InOutputCollection = CType(xs.Deserialize(fs), InOutputCollection)
+                Return o
+            End Using
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -177,11 +177,11 @@ Public Class InOutputCollection
     ''' </summary>
     Public Shared Function DeserializeObject(ByVal filename As String) As InOutputCollection ' Item austauschen gegen ihres
         Try
-            Dim fs As New FileStream(filename, FileMode.Open)
-            Dim xs As New XmlSerializer(GetType(InOutputCollection)) ' Change it with your own
-            Dim o As InOutputCollection = CType(xs.Deserialize(fs), InOutputCollection)
-            fs.Close()
-            Return o
+            Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+                Dim xs As New XmlSerializer(GetType(InOutputCollection)) ' Change it with your own
+                Dim o As InOutputCollection = CType(xs.Deserialize(fs), InOutputCollection)
+                Return o
+            End Using
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -246,7 +246,7 @@ Public Class WorkspaceCollection
     ' wird vom Element selber aus einem Objekt instanziiert
     Public Overridable Function Add(ByVal value As WorkspaceEntry) As Integer
 
-        List.Add(value)
+        Return List.Add(value)
 
     End Function
 
@@ -265,12 +265,12 @@ Public Class WorkspaceCollection
     ' Item austauschen gegen ihres
     ' Ausserdem gibt es durch XMLInclude die Möglichkeit, auch abgeleitete Klassen zu speichern!
     ' Dadurch kann auch Polymorphie verwendet werden!
-    Public Shared Sub SerializeObject(ByVal filename As String, ByVal col As WorkspaceEntry, ByVal ExtraTypes() As System.Type)
+    Public Shared Sub SerializeObject(ByVal filename As String, ByVal col As WorkspaceCollection, ByVal ExtraTypes() As System.Type)
         Try
-            Dim xs As New XmlSerializer(GetType(WorkspaceEntry), ExtraTypes) ' Change it with your own
-            Dim writer As New StreamWriter(filename)
-            xs.Serialize(writer, col)
-            writer.Close()
+            Dim xs As New XmlSerializer(GetType(WorkspaceCollection), ExtraTypes) ' Change it with your own
+            Using writer As New StreamWriter(filename)
+                xs.Serialize(writer, col)
+            End Using
         Catch ex As InvalidOperationException
             Throw New Exception("Check class cItem, all derrived classes must be listed with the [ XmlInclude(GetType(derrivedClass)) ] attribute!")
         End Try
@@ -282,9 +282,9 @@ Public Class WorkspaceCollection
     Public Shared Sub SerializeObject(ByVal filename As String, ByVal col As WorkspaceCollection)
         Try
             Dim xs As New XmlSerializer(GetType(WorkspaceCollection)) ' Change it with your own
-            Dim writer As New StreamWriter(filename)
-            xs.Serialize(writer, col)
-            writer.Close()
+            Using writer As New StreamWriter(filename)
+                xs.Serialize(writer, col)
+            End Using
         Catch ex As InvalidOperationException
             Throw New Exception("Check class cItem, all derrived classes must be listed with the [ XmlInclude(GetType(derrivedClass)) ] attribute!")
         End Try
@@ -293,11 +293,11 @@ Public Class WorkspaceCollection
     ' Ab hier ist alle für der Serialisierung zugeschnitten
     Public Shared Function DeserializeObject(ByVal filename As String, ByVal ExtraTypes() As System.Type) As WorkspaceCollection ' Item austauschen gegen ihres
         Try
-            Dim fs As New FileStream(filename, FileMode.Open)
-            Dim xs As New XmlSerializer(GetType(WorkspaceCollection), ExtraTypes) ' Change it with your own
-            Dim o As WorkspaceCollection = CType(xs.Deserialize(fs), WorkspaceCollection)
-            fs.Close()
-            Return o
+            Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+                Dim xs As New XmlSerializer(GetType(WorkspaceCollection), ExtraTypes) ' Change it with your own
+                Dim o As WorkspaceCollection = CType(xs.Deserialize(fs), WorkspaceCollection)
+                Return o
+            End Using
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -309,11 +309,11 @@ Public Class WorkspaceCollection
     ''' </summary>
     Public Shared Function DeserializeObject(ByVal filename As String) As WorkspaceCollection ' Item austauschen gegen ihres
         Try
-            Dim fs As New FileStream(filename, FileMode.Open)
-            Dim xs As New XmlSerializer(GetType(WorkspaceCollection)) ' Change it with your own
-            Dim o As WorkspaceCollection = CType(xs.Deserialize(fs), WorkspaceCollection)
-            fs.Close()
-            Return o
+            Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+                Dim xs As New XmlSerializer(GetType(WorkspaceCollection)) ' Change it with your own
+                Dim o As WorkspaceCollection = CType(xs.Deserialize(fs), WorkspaceCollection)
+                Return o
+            End Using
         Catch ex As Exception
             Throw (ex)
         End Try

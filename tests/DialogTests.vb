@@ -98,6 +98,7 @@ Public Class DialogTests
         Next
         Assert.True(LanguageSupport.InitLanguageSupport(sDictionary))
         Assert.Equal({"English", "Deutsch"}, LanguageSupport.Languages.Select(Function(o) o.text))
+        Assert.Equal({-1, -1}, LanguageSupport.Languages.Select(Function(o) o.dimid))
         For Each sLanguage As String In {"1031", "1033"}
             Assert.True(LanguageSupport.SetLanguageFromFile(sDictionary, sLanguage))
             Assert.Empty(aKeys.Where(Function(k) LanguageSupport.GetNLSString(k).StartsWith("#")))

@@ -61,6 +61,8 @@ Public Class MainWindowTests
         oWorkspace.Add(New WorkspaceEntry With {.m_Filename = "plant_Slave00.PSY", .m_Width = 500, .m_Height = 400})
         WorkspaceCollection.SerializeObject(Path.Combine(sDir, "plant.PWX"), oWorkspace)
         Assert.Equal("plant_Slave00.PSY", WorkspaceCollection.DeserializeObject(Path.Combine(sDir, "plant.PWX"))(0).m_Filename)
+        WorkspaceCollection.SerializeObject(Path.Combine(sDir, "extra.PWX"), oWorkspace, New Type() {})
+        Assert.Equal("plant_Slave00.PSY", WorkspaceCollection.DeserializeObject(Path.Combine(sDir, "extra.PWX"), New Type() {})(0).m_Filename)
         m_oMain = StartMain(SavedModbusSlave(Path.Combine(sDir, "single.PSY"), "4"), Path.Combine(sDir, "plant.PWX"))
         Dim aAddresses = m_oMain.MdiChildren.OfType(Of frmModBusSlave).Select(Function(o) o.txtSlaveAddr.Text)
         Assert.Equal({"4", "9"}, aAddresses)
@@ -152,6 +154,8 @@ Public Class MainWindowTests
         Assert.Equal({"/tmp/plant.PWX"}, m_oMain.MRUWorkspaceList.MruListArray.Cast(Of String))
         m_oMain.ModBusToolStripbutton.PerformClick()
         Assert.Equal("Modbus:NOT CONNECTED", m_oMain.StatusStrip.Items(1).Text)
+        m_oMain.MRUFilesList.AddNewFile("/tmp/plant/line-01/slave.PSY")
+        Assert.Equal("&1. /tmp/plant/line-01/slave.PSY", m_oMain.MRUFileToolStripMenuItem.DropDownItems(0).Text)
     End Sub
 
     <Fact>
