@@ -41,9 +41,10 @@ Public Class frmOptions
         'Profibus
         Try
             optPBHWSiemensCP.Checked = (CLng(MyRegistry.RegReadValue("SimNetPBHW", "0")) <> 0)
-            ' Softing is assigned last, so when both registry values are nonzero it wins and the
-            ' radio group clears the Siemens option. A non-numeric value in either key falls to
-            ' the Catch, which selects Softing.
+            optPBHWIfak.Checked = (CLng(MyRegistry.RegReadValue("IfakPBHW", "0")) <> 0)
+            ' Softing is assigned last, so when more than one registry value is nonzero it wins
+            ' and the radio group clears the other options. A non-numeric value in any key falls
+            ' to the Catch, which selects Softing.
             optPBHWSofting.Checked = (CLng(MyRegistry.RegReadValue("SoftingPBHW", "1")) <> 0)
         Catch ex As Exception
             optPBHWSiemensCP.Checked = False
@@ -57,6 +58,7 @@ Public Class frmOptions
             optCP1.Checked = True
         End If
         txtSIInterfaceNumber.Text = MyRegistry.RegReadValue("SoftingPBInterfaceNumber", "0")
+        txtIfakDeviceNumber.Text = MyRegistry.RegReadValue("IfakPBDevicNumber", "")
 
         'Modbus
         m_sPortNames = SerialPortHelper.GetSerialFriendlyNames()

@@ -46,6 +46,21 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub Options_KeepTheStoredIfakChoiceAndDeviceNumber()
+        MyRegistry.RegWriteValue("SimNetPBHW", "0")
+        MyRegistry.RegWriteValue("SoftingPBHW", "0")
+        MyRegistry.RegWriteValue("IfakPBHW", "1")
+        MyRegistry.RegWriteValue("IfakPBDevicNumber", "5")
+        m_oMain = StartMain()
+        Using oDialogs As New DialogWatcher(Sub(oForm) CType(oForm, frmOptions).OK_Button.PerformClick())
+            m_oMain.OptionsToolStripButton.PerformClick()
+            Assert.Empty(oDialogs.Messages)
+        End Using
+        Assert.Equal({"0", "0", "1", "5"}, {RegistryValue("SimNetPBHW"), RegistryValue("SoftingPBHW"), RegistryValue("IfakPBHW"), RegistryValue("IfakPBDevicNumber")})
+        MyRegistry.RegWriteValue("SoftingPBHW", "1")
+    End Sub
+
+    <Fact>
     Public Sub ControlPanelButtons_StartTheApplets()
         m_oMain = StartMain()
         Using oDialogs As New DialogWatcher(Sub(oForm)
