@@ -26,6 +26,7 @@ Public Class MBMaster
     Private m_bRequestPending As Boolean = False
     Private m_timTimeout As System.Threading.Timer
     Private m_sResPdu As String = ""
+    Private ReadOnly m_oResLock As New Object
 
     Private Const MBMINPDULEN As Byte = 4
 
@@ -142,13 +143,19 @@ Public Class MBMaster
         dtTimeOut = Now.AddMilliseconds(iTimeout)
 
         ' Old bytes are cleared first, so only data that arrives within the window counts. The
-        ' function returns True on the first byte seen.
-        DiscardInBuffer()
+        ' function returns True on the first byte seen. Meanwhile the DataReceived handler leaves
+        ' incoming bytes alone.
+        m_bRequestPending = True
+        Try
+            DiscardInBuffer()
 
-        Do
-            If BytesToRead > 0 Then Return True
-            If Application.MessageLoop Then Application.DoEvents()
-        Loop Until Now >= dtTimeOut
+            Do
+                If BytesToRead > 0 Then Return True
+                If Application.MessageLoop Then Application.DoEvents()
+            Loop Until Now >= dtTimeOut
+        Finally
+            m_bRequestPending = False
+        End Try
 
         Return False
     End Function
@@ -167,110 +174,115 @@ Public Class MBMaster
             swModbus = New IO.StreamWriter("C:\MBMASTER.log", True, System.Text.Encoding.ASCII)
         End If
 
+        ' However this ends, the DataReceived handler takes unsolicited bytes again.
+        Try
 ' Every retry clears the input buffer first, so a late reply to the previous attempt is discarded.
 ' The timeout window also restarts below.
 L1:
-        DiscardInBuffer()
+            DiscardInBuffer()
 
-        u8ReqData = HexStringToByteArray(sReqPdu)
+            u8ReqData = HexStringToByteArray(sReqPdu)
 
-        sResPdu = ""
+            sResPdu = ""
 
-        logBuf = ""
+            logBuf = ""
 
 
-        RaiseEvent MBDataSend(sReqPdu)
+            RaiseEvent MBDataSend(sReqPdu)
 
-        '---- Send the request
-        Write(u8ReqData, 0, u8ReqData.Length)
+            ' While this is True, the DataReceived handler leaves incoming bytes alone so this loop
+            ' can read them. It is set before the request goes out, so that a quick reply stays
+            ' here; a request that waits for no reply clears it again as it returns.
+            m_bRequestPending = True
 
-        If m_bLogging Then
-            swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " REQ: " & sReqPdu)
-        End If
+            '---- Send the request
+            Write(u8ReqData, 0, u8ReqData.Length)
 
-        '---- Report Slave ID to an actual not existing slave address will lead to a timeout, so we can't wait for a response in async mode
-        If bAsync Or sReqPdu.Substring(0, 2) = "00" Then        'Broadcast will not create a response
             If m_bLogging Then
-                swModbus.Close()
+                swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " REQ: " & sReqPdu)
             End If
-            Return ""
-        End If
 
-        dtTimeout = Now.AddMilliseconds(m_iTimeOut)
-        ' While this is True, the DataReceived handler leaves incoming bytes alone so this loop
-        ' can read them.
-        m_bRequestPending = True
-        '---- wait for response
-        Do
-            i32Bytes = BytesToRead
+            '---- Report Slave ID to an actual not existing slave address will lead to a timeout, so we can't wait for a response in async mode
+            If bAsync Or sReqPdu.Substring(0, 2) = "00" Then        'Broadcast will not create a response
+                If m_bLogging Then
+                    swModbus.Close()
+                End If
+                Return ""
+            End If
 
-            If i32Bytes > 0 Then
-                ' ReDim allocates i32Bytes + 1 elements, and only the first i32Bytes are read and
-                ' converted.
-                ReDim u8ResData(i32Bytes)
-                Read(u8ResData, 0, i32Bytes)
+            dtTimeout = Now.AddMilliseconds(m_iTimeOut)
+            '---- wait for response
+            Do
+                i32Bytes = BytesToRead
 
-                sResPdu = sResPdu & HexStringFromByteArray(u8ResData, i32Bytes)
+                If i32Bytes > 0 Then
+                    ' ReDim allocates i32Bytes + 1 elements, and only the first i32Bytes are read and
+                    ' converted.
+                    ReDim u8ResData(i32Bytes)
+                    Read(u8ResData, 0, i32Bytes)
 
-                While sResPdu.Length > 3
-                    ' Resynchronise by dropping one leading byte at a time until the address and
-                    ' function code match the request. Bit 7 is masked because exception replies
-                    ' set it on the function code. The dropped bytes are kept in logBuf for the
-                    ' timeout log line.
-                    If (sResPdu.Substring(0, 2) <> sReqPdu.Substring(0, 2)) Or (ByteFromArray(sResPdu, 1) And 127) <> ByteFromArray(sReqPdu, 1) Then
-                        logBuf = logBuf & sResPdu.Substring(0, 2)
-                        sResPdu = sResPdu.Substring(2)
-                    Else
-                        Exit While
-                    End If
-                End While
+                    sResPdu = sResPdu & HexStringFromByteArray(u8ResData, i32Bytes)
 
-                ' At least 4 bytes are needed: address, function code and two CRC bytes.
-                If sResPdu.Length >= 4 + 4 Then
-                    ' Running the CRC over a whole frame, including its own two CRC bytes, gives
-                    ' zero. A zero result therefore means a complete, intact reply; a partial or
-                    ' corrupt one keeps the loop waiting.
-                    If CalcCRC16(sResPdu) = 0 Then
-                        If m_bLogging Then
-                            swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " RES: " & sResPdu)
+                    While sResPdu.Length > 3
+                        ' Resynchronise by dropping one leading byte at a time until the address and
+                        ' function code match the request. Bit 7 is masked because exception replies
+                        ' set it on the function code. The dropped bytes are kept in logBuf for the
+                        ' timeout log line.
+                        If (sResPdu.Substring(0, 2) <> sReqPdu.Substring(0, 2)) Or (ByteFromArray(sResPdu, 1) And 127) <> ByteFromArray(sReqPdu, 1) Then
+                            logBuf = logBuf & sResPdu.Substring(0, 2)
+                            sResPdu = sResPdu.Substring(2)
+                        Else
+                            Exit While
                         End If
+                    End While
 
+                    ' At least 4 bytes are needed: address, function code and two CRC bytes.
+                    If sResPdu.Length >= 4 + 4 Then
+                        ' Running the CRC over a whole frame, including its own two CRC bytes, gives
+                        ' zero. A zero result therefore means a complete, intact reply; a partial or
+                        ' corrupt one keeps the loop waiting.
+                        If CalcCRC16(sResPdu) = 0 Then
+                            If m_bLogging Then
+                                swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " RES: " & sResPdu)
+                            End If
+
+                            If m_bLogging Then
+                                swModbus.Close()
+                            End If
+
+                            RaiseEvent MBDataReceived(sResPdu)
+                            Return sResPdu
+                        End If
+                    End If
+
+                End If
+
+                ' The deadline is checked only after reading, so bytes already received at the
+                ' deadline are still evaluated.
+                If Now > dtTimeout Then
+                    If m_bLogging Then
+                        swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " TIMEOUT: " & logBuf & " " & sResPdu)
+                    End If
+                    'Timeout - Retry
+                    If iAttemps < m_iRetries Then
+                        iAttemps += 1
+                        GoTo L1
+                    Else
                         If m_bLogging Then
                             swModbus.Close()
                         End If
-
-                        RaiseEvent MBDataReceived(sResPdu)
-                        m_bRequestPending = False
-                        Return sResPdu
+                        Throw New TimeoutException
                     End If
                 End If
 
-            End If
-
-            ' The deadline is checked only after reading, so bytes already received at the
-            ' deadline are still evaluated.
-            If Now > dtTimeout Then
-                If m_bLogging Then
-                    swModbus.WriteLine(System.Environment.TickCount.ToString("00000000") & " TIMEOUT: " & logBuf & " " & sResPdu)
-                End If
-                'Timeout - Retry
-                If iAttemps < m_iRetries Then
-                    iAttemps += 1
-                    GoTo L1
-                Else
-                    If m_bLogging Then
-                        swModbus.Close()
-                    End If
-                    m_bRequestPending = False
-                    Throw New TimeoutException
-                End If
-            End If
-
-            ' On a thread that runs a message loop, its messages keep being processed during the
-            ' busy wait, so event handlers can run before this call returns. Other threads, such
-            ' as the poller's, pump nothing: under Mono that would take the UI thread's events.
-            If Application.MessageLoop Then Application.DoEvents()
-        Loop
+                ' On a thread that runs a message loop, its messages keep being processed during the
+                ' busy wait, so event handlers can run before this call returns. Other threads, such
+                ' as the poller's, pump nothing: under Mono that would take the UI thread's events.
+                If Application.MessageLoop Then Application.DoEvents()
+            Loop
+        Finally
+            m_bRequestPending = False
+        End Try
     End Function
 
 
@@ -386,54 +398,60 @@ L1:
         Dim u8ResData() As Byte
         Dim i32Bytes As Integer
         Dim iOffset As Integer = 8
+        ' The leftover bytes and their timer are shared with TimeoutCallback.
+        SyncLock m_oResLock
+            If (Not m_timTimeout Is Nothing) Then
+                m_timTimeout.Dispose()
+                m_timTimeout = Nothing
+            End If
+            If Not m_bRequestPending Then
+                i32Bytes = BytesToRead
+                ReDim u8ResData(i32Bytes)
 
-        If (Not m_timTimeout Is Nothing) Then
-            m_timTimeout.Dispose()
-            m_timTimeout = Nothing
-        End If
-        If Not m_bRequestPending Then
-            i32Bytes = BytesToRead
-            ReDim u8ResData(i32Bytes)
+                Try
+                    Read(u8ResData, 0, i32Bytes)
 
-            Try
-                Read(u8ResData, 0, i32Bytes)
+                    m_sResPdu = m_sResPdu & HexStringFromByteArray(u8ResData, i32Bytes)
 
-                m_sResPdu = m_sResPdu & HexStringFromByteArray(u8ResData, i32Bytes)
+                    ' Grow a candidate frame one byte at a time from 4 bytes until its CRC checks out.
+                    ' Report it, then start again on the rest.
+                    While iOffset <= m_sResPdu.Length
+                        If CalcCRC16(m_sResPdu.Substring(0, iOffset)) = 0 Then
+                            RaiseEvent MBDataReceived(m_sResPdu.Substring(0, iOffset))
+                            m_sResPdu = m_sResPdu.Substring(iOffset)
+                            iOffset = 8
+                        Else
+                            iOffset += 2
+                        End If
+                    End While
 
-                ' Grow a candidate frame one byte at a time from 4 bytes until its CRC checks out.
-                ' Report it, then start again on the rest.
-                While iOffset <= m_sResPdu.Length
-                    If CalcCRC16(m_sResPdu.Substring(0, iOffset)) = 0 Then
-                        RaiseEvent MBDataReceived(m_sResPdu.Substring(0, iOffset))
-                        m_sResPdu = m_sResPdu.Substring(iOffset)
-                        iOffset = 8
-                    Else
-                        iOffset += 2
+                    ' Leftover bytes get 250 ms to complete. New data cancels the timer first, and if
+                    ' it expires they go out through MBDataDisposed.
+                    If m_sResPdu.Length > 0 Then
+                        Dim timerDelegate As TimerCallback = AddressOf TimeoutCallback
+                        Dim timerTest As New AutoResetEvent(False)
+
+                        m_timTimeout = New System.Threading.Timer(timerDelegate, timerTest, 250, Timeout.Infinite)
                     End If
-                End While
-
-                ' Leftover bytes get 250 ms to complete. New data cancels the timer first, and if
-                ' it expires they go out through MBDataDisposed.
-                If m_sResPdu.Length > 0 Then
-                    Dim timerDelegate As TimerCallback = AddressOf TimeoutCallback
-                    Dim timerTest As New AutoResetEvent(False)
-
-                    m_timTimeout = New System.Threading.Timer(timerDelegate, timerTest, 250, Timeout.Infinite)
-                End If
-            Catch ex As Exception
-            End Try
-        End If
+                Catch ex As Exception
+                End Try
+            End If
+        End SyncLock
     End Sub
 
     ''' <summary>
     ''' This runs on a thread pool thread, so MBDataDisposed handlers run off the UI thread.
     ''' </summary>
     Private Sub TimeoutCallback(ByVal stateInfo As Object)
-        m_timTimeout.Dispose()
-        m_timTimeout = Nothing
+        SyncLock m_oResLock
+            ' New data may have cancelled the timer while this callback waited for the lock.
+            If m_timTimeout Is Nothing Then Return
+            m_timTimeout.Dispose()
+            m_timTimeout = Nothing
 
-        RaiseEvent MBDataDisposed(m_sResPdu)
-        m_sResPdu = ""
+            RaiseEvent MBDataDisposed(m_sResPdu)
+            m_sResPdu = ""
+        End SyncLock
     End Sub
 
     Public Event MBDataSend(ByVal sMBPDU As String)
