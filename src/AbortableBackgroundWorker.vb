@@ -6,7 +6,8 @@ Public Class AbortableBackgroundWorker
     Protected Overrides Sub OnDoWork( _
      ByVal e As System.ComponentModel.DoWorkEventArgs)
 
-        ' The thread is kept so Abort can target the thread that is running this work.
+        ' The thread is kept so Abort can target the thread that is running this work, and
+        ' only while it runs it.
         workerThread = System.Threading.Thread.CurrentThread
 
         Try
@@ -14,6 +15,8 @@ Public Class AbortableBackgroundWorker
         Catch ex As System.Threading.ThreadAbortException
             e.Cancel = True
             System.Threading.Thread.ResetAbort()
+        Finally
+            workerThread = Nothing
         End Try
     End Sub
 

@@ -123,6 +123,7 @@ TryAgain:
                 ' again.
                 MRUFilesList.RemoveFile(valFileName)
                 MsgBox(LanguageSupport.GetNLSString("FILELOADERROR") & vbCrLf & valFileName, MsgBoxStyle.Critical)
+                NewMDIChild.Dispose()
                 NewMDIChild = Nothing
             End If
         End If
@@ -144,6 +145,7 @@ TryAgain:
                 Catch ex As Exception
                 End Try
                 MsgBox(LanguageSupport.GetNLSString("FILELOADERROR") & vbCrLf & valFileName, MsgBoxStyle.Critical)
+                NewMDIChild.Dispose()
                 NewMDIChild = Nothing
             End If
         End If
@@ -375,6 +377,7 @@ TryAgain:
                     Else
                         ' A slave file that fails to load is skipped without a message, and
                         ' the rest of the workspace still loads.
+                        oSlave.Dispose()
                         oSlave = Nothing
                     End If
                 End If
@@ -389,6 +392,7 @@ TryAgain:
                         oMBSlave.Width = CInt(oEntry.m_Width)
                         oMBSlave.Height = CInt(oEntry.m_Height)
                     Else
+                        oMBSlave.Dispose()
                         oMBSlave = Nothing
                     End If
                 End If
@@ -582,11 +586,14 @@ TryAgain:
 
         LanguageSupport.GetNLSStrings(Me, Nothing)
 
+        'Initialize and load the MRU lists
+        MRUFilesList = New MruList(MRUFileToolStripMenuItem)
+        MRUWorkspaceList = New MruList(MRUWorkspaceToolStripMenuItem)
+        LoadMruList()
+
         ' A name containing PWX anywhere, in any case, is opened as a workspace. Any other
         ' name is opened as a single slave.
         For Each sFilePath As String In My.Application.CommandLineArgs
-            Dim oProfiBus As New frmProfiBusSlave
-            oProfiBus.MdiParent = Me
             Files.SplitPath(sFilePath, sDrive, sDir, sFile, sExt, sFileName)
             If InStr(UCase(sFileName), "PWX") Then
                 If Not WorkspaceLoad(sFilePath) Then
@@ -604,11 +611,6 @@ TryAgain:
         m_bModBusEnabled = CBool(MyRegistry.RegReadValue("ModBusActive", False))
         ModBusToolStripbutton.Checked = m_bModBusEnabled
         CheckMenuDependecies()
-
-        'Initialize and load the MRU lists
-        MRUFilesList = New MruList(MRUFileToolStripMenuItem)
-        MRUWorkspaceList = New MruList(MRUWorkspaceToolStripMenuItem)
-        LoadMruList()
     End Sub
 
     ''' <summary>
@@ -952,6 +954,7 @@ TryAgain:
                 End If
             Catch ex As Exception
                 MsgBox(LanguageSupport.GetNLSString("ERRORINITIALIZATIONCOMMLIB") & vbCrLf & ex.Message)
+                oProfiBusMaster = Nothing
                 StatusStrip.Items(0).Text = "Profibus:" & LanguageSupport.GetNLSString("NOTCONNECTED")
             End Try
         End If
@@ -976,6 +979,7 @@ TryAgain:
                 End If
             Catch ex As Exception
                 MsgBox(LanguageSupport.GetNLSString("ERRORINITIALIZATIONCOMMLIB") & vbCrLf & ex.Message)
+                oProfiBusMaster = Nothing
                 StatusStrip.Items(0).Text = "Profibus:" & LanguageSupport.GetNLSString("NOTCONNECTED")
             End Try
         End If
@@ -1185,9 +1189,13 @@ TryAgain:
             If Not bOnline Then
                 DeininitializeProfibusHW()
             End If
-        Catch
-            ' Any error releases the interface, even one that was operating before.
-            DeininitializeProfibusHW()
+        Catch ex As Exception
+            ' An error is shown, and only an interface set up here is released again.
+            frmWait.Close()
+            MsgBox(LanguageSupport.GetNLSString("ERRORLIVELISTGENERATION") & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+            If Not bOnline Then
+                DeininitializeProfibusHW()
+            End If
         End Try
     End Sub
 
@@ -1243,50 +1251,60 @@ TryAgain:
         ' still busy after 3000 ms.
         Do
             Dim result As ModbusSlaveHandle
-            For Each oChildFrm As Form In Me.MdiChildren
+            ' The list of windows is taken on the window's own thread.
+            For Each oChildFrm As Form In CType(Invoke(New Func(Of Form())(Function() MdiChildren)), Form())
                 Dim sAddress As Byte
                 If TypeOf oChildFrm Is frmModBusSlave Then
                     oActMBFrame = CType(oChildFrm, frmModBusSlave)
-                    sAddress = CByte(oActMBFrame.txtSlaveAddr.Text)
-                    Dim readOffset As UShort = CUShort(oActMBFrame.txtReadRegisterStart.Text)
-                    Dim readCount As UShort = CUShort(oActMBFrame.txtReadRegisterCount.Text)
-                    Dim writeOffset As UShort = CUShort(oActMBFrame.txtWriteRegisterStart.Text)
-                    Dim writeCount As UShort = CUShort(oActMBFrame.txtWriteRegisterCount.Text)
-                    Dim sOutputData As String
-
-                    ' oActMBFrame and bOperationInput tell the MBDataSend and MBDataReceived
-                    ' callbacks where to log. False sends the write traffic to the slave's
-                    ' output log, and True before the read sends it to the input log. Both
-                    ' must be set before the matching ModBusMaster call.
-                    bOperationInput = False
-                    If oActMBFrame.m_bOutput Then
-                        Try
-                            ModBusMaster.WriteHoldingRegister(sAddress, writeOffset, writeCount, oActMBFrame.m_sOutputData)
-                        Catch ex As Exception
-                        End Try
-                        ' The flag is cleared even if the write failed, so a failed write is
-                        ' not repeated until new output is flagged.
-                        oActMBFrame.m_bOutput = False
-                    End If
-
-                    result.Connected = False
-                    ' Placeholder of readCount × 2 zero characters, so 3 registers give
-                    ' "000000". It is reported when the read fails.
-                    result.Data = New String("0"c, readCount * 2)
-                    result.Slave = oActMBFrame
-
-                    bOperationInput = True
+                    ' A field that is not a number ends only this slave's turn, with an error line in
+                    ' its input log, and the other slaves are still polled.
                     Try
-                        sOutputData = ModBusMaster.ReadInputRegister(sAddress, readOffset, readCount)
-                        result.Data = sOutputData.Substring(4)
-                        result.Connected = True
-                    Catch dw As Exception
+                        ' The fields are read on the window's own thread.
+                        Dim aFields() As String = Invoke(New Func(Of String())(Function() {oActMBFrame.txtSlaveAddr.Text, oActMBFrame.txtReadRegisterStart.Text, oActMBFrame.txtReadRegisterCount.Text, oActMBFrame.txtWriteRegisterStart.Text, oActMBFrame.txtWriteRegisterCount.Text}))
+                        sAddress = CByte(aFields(0))
+                        Dim readOffset As UShort = CUShort(aFields(1))
+                        Dim readCount As UShort = CUShort(aFields(2))
+                        Dim writeOffset As UShort = CUShort(aFields(3))
+                        Dim writeCount As UShort = CUShort(aFields(4))
+                        Dim sOutputData As String
+
+                        ' oActMBFrame and bOperationInput tell the MBDataSend and MBDataReceived
+                        ' callbacks where to log. False sends the write traffic to the slave's
+                        ' output log, and True before the read sends it to the input log. Both
+                        ' must be set before the matching ModBusMaster call.
+                        bOperationInput = False
+                        If oActMBFrame.m_bOutput Then
+                            Try
+                                ModBusMaster.WriteHoldingRegister(sAddress, writeOffset, writeCount, oActMBFrame.m_sOutputData)
+                            Catch ex As Exception
+                                oActMBFrame.LogOperationOutput("ERR: " & ex.Message, 2)
+                            End Try
+                            ' The flag is cleared even if the write failed, so a failed write is
+                            ' not repeated until new output is flagged.
+                            oActMBFrame.m_bOutput = False
+                        End If
+
                         result.Connected = False
-                        oActMBFrame.LogOperationInput("Timeout! ", 2)
+                        ' Placeholder of readCount × 2 zero characters, so 3 registers give
+                        ' "000000". It is reported when the read fails.
+                        result.Data = New String("0"c, readCount * 2)
+                        result.Slave = oActMBFrame
+
+                        bOperationInput = True
+                        Try
+                            sOutputData = ModBusMaster.ReadInputRegister(sAddress, readOffset, readCount)
+                            result.Data = sOutputData.Substring(4)
+                            result.Connected = True
+                        Catch dw As Exception
+                            result.Connected = False
+                            oActMBFrame.LogOperationInput("Timeout! ", 2)
+                        End Try
+                        ' ModbusSlaveHandle is a Structure, so each report carries its own copy of
+                        ' the result.
+                        ModBusSlaveHandler.ReportProgress(0, result)
+                    Catch ex As Exception
+                        oActMBFrame.LogOperationInput("ERR: " & ex.Message, 2)
                     End Try
-                    ' ModbusSlaveHandle is a Structure, so each report carries its own copy of
-                    ' the result.
-                    ModBusSlaveHandler.ReportProgress(0, result)
                 End If
                 Thread.Sleep(250)
             Next oChildFrm

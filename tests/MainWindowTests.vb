@@ -63,9 +63,17 @@ Public Class MainWindowTests
         Assert.Equal("plant_Slave00.PSY", WorkspaceCollection.DeserializeObject(Path.Combine(sDir, "plant.PWX"))(0).m_Filename)
         WorkspaceCollection.SerializeObject(Path.Combine(sDir, "extra.PWX"), oWorkspace, New Type() {})
         Assert.Equal("plant_Slave00.PSY", WorkspaceCollection.DeserializeObject(Path.Combine(sDir, "extra.PWX"), New Type() {})(0).m_Filename)
-        m_oMain = StartMain(SavedModbusSlave(Path.Combine(sDir, "single.PSY"), "4"), Path.Combine(sDir, "plant.PWX"))
+        Dim sBroken As String = Path.Combine(sDir, "broken.PSX")
+        File.WriteAllText(sBroken, "<PTMFile>")
+        Dim sSingle As String = SavedModbusSlave(Path.Combine(sDir, "single.PSY"), "4")
+        Using oDialogs As New DialogWatcher
+            m_oMain = StartMain(sSingle, Path.Combine(sDir, "plant.PWX"), sBroken)
+            Assert.Equal({"The file could not be loaded:" & vbCrLf & sBroken}, oDialogs.Messages)
+        End Using
         Dim aAddresses = m_oMain.MdiChildren.OfType(Of frmModBusSlave).Select(Function(o) o.txtSlaveAddr.Text)
         Assert.Equal({"4", "9"}, aAddresses)
+        Assert.Equal(2, m_oMain.MdiChildren.Length)
+        Assert.Equal(sSingle, m_oMain.MRUFilesList.MruListArray(0))
     End Sub
 
     <Fact>
@@ -86,6 +94,7 @@ Public Class MainWindowTests
             Assert.Equal({"The file could not be loaded:" & vbCrLf & sBroken}, oDialogs.Messages)
         End Using
         Assert.DoesNotContain(sBroken, m_oMain.MRUFilesList.MruListArray.Cast(Of String))
+        Assert.Empty(m_oMain.MdiChildren)
         m_oMain.MRUFileToolStripMenuItem.DropDownItems(0).PerformClick()
         Assert.Equal("12", m_oMain.MdiChildren.OfType(Of frmModBusSlave).Single.txtSlaveAddr.Text)
     End Sub

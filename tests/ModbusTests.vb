@@ -89,6 +89,10 @@ Public Class ModbusTests
         Assert.Contains("REQ: 01 10 00 00 00 01 02 12 34", oFirst.rtbOutputLog.Text)
         Assert.Contains("RES: 01 04 02 12 34", oFirst.rtbInputLog.Text)
         Assert.Equal("NOT CONNECTED", oSecond.txtState.Text)
+        oSecond.txtSlaveAddr.Text = ""
+        Assert.True(Pump(Function() oSecond.rtbInputLog.Text.Contains("ERR: ")))
+        oFirst.rtbInputLog.Clear()
+        Assert.True(Pump(Function() oFirst.rtbInputLog.Text.Contains("RES: 01 04 02 12 34")))
         m_oMain.OfflineToolStripButton_Click(Nothing, EventArgs.Empty)
         Assert.Null(m_oMain.ModBusMaster)
         Assert.Equal("NOT CONNECTED", oFirst.txtState.Text)
@@ -133,6 +137,24 @@ Public Class ModbusTests
         oSilent.cmdDisconnect.PerformClick()
         AppDomain.CurrentDomain.SetData("Seen", {iAbout.ToString, CStr(oAnswering.dgvInputs.Rows(0).Cells(4).Value), bLogGrew.ToString, oSilent.txtState.Text, (oMain.ModBusMaster Is Nothing).ToString})
         CloseMain(oMain)
+    End Sub
+
+    <Fact>
+    Public Sub PollerAbort_AfterItsWorkEnded_LeavesTheThreadAlone()
+        Dim oWorker As New AbortableBackgroundWorker
+        Dim oWorkEnded As New Threading.ManualResetEvent(False)
+        Dim bLaterWorkDone As Boolean
+        Dim oThread As New Threading.Thread(Sub()
+                                                CallPrivate(oWorker, "OnDoWork", New ComponentModel.DoWorkEventArgs(Nothing))
+                                                oWorkEnded.Set()
+                                                Threading.Thread.Sleep(500)
+                                                bLaterWorkDone = True
+                                            End Sub)
+        oThread.Start()
+        oWorkEnded.WaitOne()
+        oWorker.Abort()
+        oThread.Join()
+        Assert.True(bLaterWorkDone)
     End Sub
 
     <Fact>
