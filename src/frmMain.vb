@@ -1256,8 +1256,9 @@ TryAgain:
                 Dim sAddress As Byte
                 If TypeOf oChildFrm Is frmModBusSlave Then
                     oActMBFrame = CType(oChildFrm, frmModBusSlave)
-                    ' A field that is not a number ends only this slave's turn, with an error line in
-                    ' its input log, and the other slaves are still polled.
+                    ' A field that is not a number ends only this slave's turn: it is shown not
+                    ' connected, with an error line in its input log, and the other slaves are still
+                    ' polled.
                     Try
                         ' The fields are read on the window's own thread.
                         Dim aFields() As String = Invoke(New Func(Of String())(Function() {oActMBFrame.txtSlaveAddr.Text, oActMBFrame.txtReadRegisterStart.Text, oActMBFrame.txtReadRegisterCount.Text, oActMBFrame.txtWriteRegisterStart.Text, oActMBFrame.txtWriteRegisterCount.Text}))
@@ -1304,6 +1305,10 @@ TryAgain:
                         ModBusSlaveHandler.ReportProgress(0, result)
                     Catch ex As Exception
                         oActMBFrame.LogOperationInput("ERR: " & ex.Message, 2)
+                        result.Connected = False
+                        result.Data = ""
+                        result.Slave = oActMBFrame
+                        ModBusSlaveHandler.ReportProgress(0, result)
                     End Try
                 End If
                 Thread.Sleep(250)

@@ -89,10 +89,10 @@ Public Class ModbusTests
         Assert.Contains("REQ: 01 10 00 00 00 01 02 12 34", oFirst.rtbOutputLog.Text)
         Assert.Contains("RES: 01 04 02 12 34", oFirst.rtbInputLog.Text)
         Assert.Equal("NOT CONNECTED", oSecond.txtState.Text)
-        oSecond.txtSlaveAddr.Text = ""
-        Assert.True(Pump(Function() oSecond.rtbInputLog.Text.Contains("ERR: ")))
-        oFirst.rtbInputLog.Clear()
-        Assert.True(Pump(Function() oFirst.rtbInputLog.Text.Contains("RES: 01 04 02 12 34")))
+        oFirst.txtSlaveAddr.Text = ""
+        Assert.True(Pump(Function() oFirst.txtState.Text = "NOT CONNECTED" And oFirst.rtbInputLog.Text.Contains("ERR: ")))
+        oSecond.rtbInputLog.Clear()
+        Assert.True(Pump(Function() oSecond.rtbInputLog.Text.Contains("Timeout!")))
         m_oMain.OfflineToolStripButton_Click(Nothing, EventArgs.Empty)
         Assert.Null(m_oMain.ModBusMaster)
         Assert.Equal("NOT CONNECTED", oFirst.txtState.Text)
