@@ -42,9 +42,9 @@ Public Class frmOptions
         Try
             optPBHWSiemensCP.Checked = (CLng(MyRegistry.RegReadValue("SimNetPBHW", "0")) <> 0)
             optPBHWIfak.Checked = (CLng(MyRegistry.RegReadValue("IfakPBHW", "0")) <> 0)
-            ' Softing is assigned last, so when more than one registry value is nonzero it wins
-            ' and the radio group clears the other options. A non-numeric value in any key falls
-            ' to the Catch, which selects Softing.
+            ' A later option wins over an earlier one, as the radio group clears the others, so
+            ' Softing, assigned last, wins whenever its value is nonzero. A non-numeric value in
+            ' any key falls to the Catch, which selects Softing.
             optPBHWSofting.Checked = (CLng(MyRegistry.RegReadValue("SoftingPBHW", "1")) <> 0)
         Catch ex As Exception
             optPBHWSiemensCP.Checked = False
