@@ -685,13 +685,12 @@ TryAgain:
         Dim dIndex As Integer
 
         ' Registry slots are 1-based while the list is 0-based. Slots past the current count,
-        ' up to 5, are cleared so that older entries do not come back. The 5 here matches
-        ' m_NumMRUEntries.
+        ' up to m_NumMRUEntries, are cleared so that older entries do not come back.
         For dIndex = 1 To MRUFilesList.MruListArray.Count
             MyRegistry.RegWriteValue("MRUFileList" & dIndex, MRUFilesList.MruListArray.Item(dIndex - 1).ToString)
         Next dIndex
-        If MRUFilesList.MruListArray.Count < 5 Then
-            For dIndex = (MRUFilesList.MruListArray.Count + 1) To 5
+        If MRUFilesList.MruListArray.Count < m_NumMRUEntries Then
+            For dIndex = (MRUFilesList.MruListArray.Count + 1) To m_NumMRUEntries
                 MyRegistry.RegWriteValue("MRUFileList" & dIndex, "")
             Next
         End If
@@ -699,8 +698,8 @@ TryAgain:
         For dIndex = 1 To MRUWorkspaceList.MruListArray.Count
             MyRegistry.RegWriteValue("MRUWorkspaceList" & dIndex, MRUWorkspaceList.MruListArray.Item(dIndex - 1).ToString)
         Next dIndex
-        If MRUWorkspaceList.MruListArray.Count < 5 Then
-            For dIndex = (MRUWorkspaceList.MruListArray.Count + 1) To 5
+        If MRUWorkspaceList.MruListArray.Count < m_NumMRUEntries Then
+            For dIndex = (MRUWorkspaceList.MruListArray.Count + 1) To m_NumMRUEntries
                 MyRegistry.RegWriteValue("MRUWorkspaceList" & dIndex, "")
             Next
         End If
