@@ -830,9 +830,8 @@ TryAgain:
                 ' connected. The error is shown as 8 hex digits, so 18 appears as 00000012.
                 lErr = oProfiBusMaster.ModeOperate
                 If lErr <> 0 Then
-                    Dim oSender As Object = Nothing
                     MsgBox(LanguageSupport.GetNLSString("OPMODECHANGEERROR") & vbCrLf & LanguageSupport.GetNLSString("ERRORCODE") & lErr.ToString("X8") & vbCrLf & oProfiBusMaster.GetErrorDescription(lErr), MsgBoxStyle.Critical)
-                    OfflineToolStripButton_Click(oSender, oSender)
+                    OfflineToolStripButton_Click(Nothing, Nothing)
                 Else
                     m_bConnected = True
                 End If
@@ -984,7 +983,7 @@ TryAgain:
         End If
         ' The result only tells whether oProfiBusMaster is set. A master left over from an
         ' earlier call also counts, which is why callers release the hardware first.
-        Return oProfiBusMaster Is Nothing = False
+        Return oProfiBusMaster IsNot Nothing
     End Function
 
     ''' <summary>
@@ -1014,23 +1013,23 @@ TryAgain:
     ''' <remarks></remarks>
     Public Function InitializeModBusHW() As Boolean
         Dim bRet As Boolean
-        Dim fs As Parity
+        Dim eParity As Parity
         Dim stops As StopBits
         ' Keeps each serial character at 11 bits, as Modbus RTU requires. No parity uses two
         ' stop bits, and even or odd parity uses one.
         Select Case CInt(MyRegistry.RegReadValue("ModbusParity", "0"))
             Case 0 ' No Parity
                 stops = StopBits.Two
-                fs = Parity.None
+                eParity = Parity.None
             Case 1 ' Even
                 stops = StopBits.One
-                fs = Parity.Even
+                eParity = Parity.Even
             Case 2 ' Odd
                 stops = StopBits.One
-                fs = Parity.Odd
+                eParity = Parity.Odd
         End Select
         ' Registry defaults are COM1, 19200 baud, a timeout value of 100 and 3 tries.
-        ModBusMaster = New MBMaster(MyRegistry.RegReadValue("ModbusSerialPort", "COM1"), CInt(MyRegistry.RegReadValue("ModbusBaudrate", "19200")), fs, stops, CUShort(MyRegistry.RegReadValue("ModbusTimeOut", "100")))
+        ModBusMaster = New MBMaster(MyRegistry.RegReadValue("ModbusSerialPort", "COM1"), CInt(MyRegistry.RegReadValue("ModbusBaudrate", "19200")), eParity, stops, CUShort(MyRegistry.RegReadValue("ModbusTimeOut", "100")))
         ModBusMaster.SetRetries(CInt(MyRegistry.RegReadValue("ModbusTries", "3")))
         Try
             ModBusMaster.Open()
@@ -1252,7 +1251,7 @@ TryAgain:
             Dim result As ModbusSlaveHandle
             ' The list of windows is taken on the window's own thread.
             For Each oChildFrm As Form In CType(Invoke(New Func(Of Form())(Function() MdiChildren)), Form())
-                Dim sAddress As Byte
+                Dim u8SlaveAdr As Byte
                 If TypeOf oChildFrm Is frmModBusSlave Then
                     oActMBFrame = CType(oChildFrm, frmModBusSlave)
                     ' A field that is not a number ends only this slave's turn: it is shown not
@@ -1261,12 +1260,12 @@ TryAgain:
                     Try
                         ' The fields are read on the window's own thread.
                         Dim aFields() As String = Invoke(New Func(Of String())(Function() {oActMBFrame.txtSlaveAddr.Text, oActMBFrame.txtReadRegisterStart.Text, oActMBFrame.txtReadRegisterCount.Text, oActMBFrame.txtWriteRegisterStart.Text, oActMBFrame.txtWriteRegisterCount.Text}))
-                        sAddress = CByte(aFields(0))
+                        u8SlaveAdr = CByte(aFields(0))
                         Dim readOffset As UShort = CUShort(aFields(1))
                         Dim readCount As UShort = CUShort(aFields(2))
                         Dim writeOffset As UShort = CUShort(aFields(3))
                         Dim writeCount As UShort = CUShort(aFields(4))
-                        Dim sOutputData As String
+                        Dim sResponse As String
 
                         ' oActMBFrame and bOperationInput tell the MBDataSend and MBDataReceived
                         ' callbacks where to log. False sends the write traffic to the slave's
@@ -1275,7 +1274,7 @@ TryAgain:
                         bOperationInput = False
                         If oActMBFrame.m_bOutput Then
                             Try
-                                ModBusMaster.WriteHoldingRegister(sAddress, writeOffset, writeCount, oActMBFrame.m_sOutputData)
+                                ModBusMaster.WriteHoldingRegister(u8SlaveAdr, writeOffset, writeCount, oActMBFrame.m_sOutputData)
                             Catch ex As Exception
                                 oActMBFrame.LogOperationOutput("ERR: " & ex.Message, 2)
                             End Try
@@ -1292,10 +1291,10 @@ TryAgain:
 
                         bOperationInput = True
                         Try
-                            sOutputData = ModBusMaster.ReadInputRegister(sAddress, readOffset, readCount)
-                            result.Data = sOutputData.Substring(4)
+                            sResponse = ModBusMaster.ReadInputRegister(u8SlaveAdr, readOffset, readCount)
+                            result.Data = sResponse.Substring(4)
                             result.Connected = True
-                        Catch dw As Exception
+                        Catch ex As Exception
                             result.Connected = False
                             oActMBFrame.LogOperationInput("Timeout! ", 2)
                         End Try
@@ -1338,7 +1337,6 @@ TryAgain:
             result.Slave.txtState.Text = LanguageSupport.GetNLSString("NOTCONNECTED")
         End If
         result.Slave.DataChange(result.Data)
-        result = Nothing
     End Sub
 
 #End Region
