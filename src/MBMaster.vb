@@ -237,7 +237,7 @@ L1:
                     End While
 
                     ' At least 4 bytes are needed: address, function code and two CRC bytes.
-                    If sResPdu.Length >= 4 + 4 Then
+                    If sResPdu.Length >= 2 * MBMINPDULEN Then
                         ' Running the CRC over a whole frame, including its own two CRC bytes, gives
                         ' zero. A zero result therefore means a complete, intact reply; a partial or
                         ' corrupt one keeps the loop waiting.
@@ -308,7 +308,7 @@ L1:
         Dim u16Crc16 As UInt16
         Dim u8BytesCount As Integer
         Dim sResponse As String
-        Dim sResData As String
+        Dim sReqPdu As String
 
         u8BytesCount = sData.Length \ 2
 
@@ -321,12 +321,12 @@ L1:
         If u8BytesCount <> u16CountRegister * 2 Then Throw New Exception("Count bytes not equal register count")
 
 
-        sResData = HexString(u8SlaveAdr, 2) & "10" & HexString(u16FirstRegister, 4) & HexString(u16CountRegister, 4) & HexString(u8BytesCount, 2) & sData
-        u16Crc16 = CalcCRC16(sResData)
-        sResData = sResData & HexString(u16Crc16, 4)
+        sReqPdu = HexString(u8SlaveAdr, 2) & "10" & HexString(u16FirstRegister, 4) & HexString(u16CountRegister, 4) & HexString(u8BytesCount, 2) & sData
+        u16Crc16 = CalcCRC16(sReqPdu)
+        sReqPdu = sReqPdu & HexString(u16Crc16, 4)
 
         Try
-            sResponse = SendAndRequestData(sResData)
+            sResponse = SendAndRequestData(sReqPdu)
             WriteHoldingRegister = sResponse.Substring(2, sResponse.Length - 6)
         Catch ex As Exception
             Throw ex
@@ -397,7 +397,7 @@ L1:
     Private Sub MBMaster_DataReceived(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs) Handles MyBase.DataReceived
         Dim u8ResData() As Byte
         Dim i32Bytes As Integer
-        Dim iOffset As Integer = 8
+        Dim iOffset As Integer = 2 * MBMINPDULEN
         ' The leftover bytes and their timer are shared with TimeoutCallback.
         SyncLock m_oResLock
             If (Not m_timTimeout Is Nothing) Then
@@ -419,7 +419,7 @@ L1:
                         If CalcCRC16(m_sResPdu.Substring(0, iOffset)) = 0 Then
                             RaiseEvent MBDataReceived(m_sResPdu.Substring(0, iOffset))
                             m_sResPdu = m_sResPdu.Substring(iOffset)
-                            iOffset = 8
+                            iOffset = 2 * MBMINPDULEN
                         Else
                             iOffset += 2
                         End If
@@ -428,10 +428,7 @@ L1:
                     ' Leftover bytes get 250 ms to complete. New data cancels the timer first, and if
                     ' it expires they go out through MBDataDisposed.
                     If m_sResPdu.Length > 0 Then
-                        Dim timerDelegate As TimerCallback = AddressOf TimeoutCallback
-                        Dim timerTest As New AutoResetEvent(False)
-
-                        m_timTimeout = New System.Threading.Timer(timerDelegate, timerTest, 250, Timeout.Infinite)
+                        m_timTimeout = New System.Threading.Timer(AddressOf TimeoutCallback, Nothing, 250, Timeout.Infinite)
                     End If
                 Catch ex As Exception
                 End Try
