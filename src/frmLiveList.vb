@@ -19,8 +19,8 @@ Public Class frmLiveList
       Status = ByteFromArray(sAdr, adr)
       Select Case Status
         Case 0
-          sIdent = CType(frmMain.oProfiBusMaster, PTMINTERFACESLib.IPBMasterInterface).GetSlaveIdent(adr)
-          sConfig = CType(frmMain.oProfiBusMaster, PTMINTERFACESLib.IPBMasterInterface).GetSlaveConfig(adr)
+          sIdent = frmMain.oProfiBusMaster.GetSlaveIdent(adr)
+          sConfig = frmMain.oProfiBusMaster.GetSlaveConfig(adr)
           ' Pads to two digits, e.g. 5 becomes "05: " and 126 stays "126: ".
           t = adr.ToString("00: ") + "Slave"
           If sIdent.Length > 0 Then
@@ -43,9 +43,9 @@ Public Class frmLiveList
           ' Address 126 is queried even when it reports 255; it is listed as a slave only if its
           ' ident is non-empty and not "0000".
           If adr = 126 Then
-            sIdent = CType(frmMain.oProfiBusMaster, PTMINTERFACESLib.IPBMasterInterface).GetSlaveIdent(adr)
+            sIdent = frmMain.oProfiBusMaster.GetSlaveIdent(adr)
             If Not sIdent Is Nothing AndAlso (sIdent <> "0000" And sIdent <> "") Then
-              sConfig = CType(frmMain.oProfiBusMaster, PTMINTERFACESLib.IPBMasterInterface).GetSlaveConfig(adr)
+              sConfig = frmMain.oProfiBusMaster.GetSlaveConfig(adr)
               t = adr.ToString("00: ") + "Slave"
               If sIdent.Length > 0 Then
                 t = t + "  Ident: " + sIdent
