@@ -73,7 +73,7 @@ Module LanguageSupport
             ' Reached, for example, when an lcid attribute is missing or not numeric and cannot
             ' convert to Integer. Exit Function returns the default False, and entries filled
             ' before the error stay in Languages.
-            MsgBox("Error during Language support initialization!" + vbNewLine + ex.Message.ToString)
+            MsgBox("Error during Language support initialization!" + vbNewLine + ex.Message)
             Exit Function
         End Try
         Return True
@@ -105,7 +105,7 @@ Module LanguageSupport
             End If
 
         Catch ex As Exception
-            MsgBox("Error during Language support operation!" + vbNewLine + ex.Message.ToString)
+            MsgBox("Error during Language support operation!" + vbNewLine + ex.Message)
             Return False
         End Try
         Return True
@@ -178,7 +178,7 @@ Module LanguageSupport
         Catch ex As Exception
             ' A duplicate key throws in Collection.Add. Keys are compared case-insensitively, so
             ' "OK" and "ok" clash. Texts added before the error remain in LangTexts.
-            MsgBox("Error during Language support initialization!" + vbNewLine + ex.Message.ToString + vbNewLine + sKey)
+            MsgBox("Error during Language support initialization!" + vbNewLine + ex.Message + vbNewLine + sKey)
             Return False
         End Try
         Return True

@@ -267,8 +267,7 @@ Public Class MruList
             'head of string
             front_part = mruValue.Substring(0, cut_index)
             'all togehter
-            Dim result_String As String = front_part + " .. " + tail_part
-            Return result_String
+            Return front_part + " .. " + tail_part
 
         Else
             Return mruValue

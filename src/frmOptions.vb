@@ -112,7 +112,7 @@ Public Class frmOptions
             ' An empty or partly filled field fails to convert, and it gets the same message as an
             ' out-of-range value. For example, txtHSA accepts up to 999 through its mask, but only
             ' 2 to 126 passes here.
-            lValue = CType(Ctrl.Text.ToString, Long)
+            lValue = CType(Ctrl.Text, Long)
         Catch Ex As Exception
             MessageBox.Show(LanguageSupport.GetNLSString("INVALIDNUMERICVALUE1") & " " & lMin.ToString & " " & LanguageSupport.GetNLSString("INVALIDNUMERICVALUE2") & " " & lMax.ToString & " " & LanguageSupport.GetNLSString("INVALIDNUMERICVALUE3"), _
                             sName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -201,8 +201,8 @@ Public Class frmOptions
         MyRegistry.RegWriteValue("SoftingPBHW", IIf(optPBHWSofting.Checked, "1", "0").ToString)
         MyRegistry.RegWriteValue("IfakPBHW", IIf(optPBHWIfak.Checked, "1", "0").ToString)
         MyRegistry.RegWriteValue("SimNetPBAccessPoint", IIf(optCP1.Checked, "1", "2").ToString)
-        MyRegistry.RegWriteValue("SoftingPBInterfaceNumber", txtSIInterfaceNumber.Text.ToString)
-        MyRegistry.RegWriteValue("IfakPBDevicNumber", txtIfakDeviceNumber.Text.ToString)
+        MyRegistry.RegWriteValue("SoftingPBInterfaceNumber", txtSIInterfaceNumber.Text)
+        MyRegistry.RegWriteValue("IfakPBDevicNumber", txtIfakDeviceNumber.Text)
 
         'ModBus
         For Each oPortname As KeyValuePair(Of String, String) In m_sPortNames
@@ -272,7 +272,7 @@ Public Class frmOptions
         Try
             ' Shell returns without waiting for the applet, so the dialog stays usable while it is
             ' open. An exception means rundll32 could not be started.
-            Dim lRc As Integer = Shell("rundll32.exe shell32.dll,Control_RunDLL S7EPATDX.cpl", AppWinStyle.NormalFocus)
+            Shell("rundll32.exe shell32.dll,Control_RunDLL S7EPATDX.cpl", AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox(LanguageSupport.GetNLSString("ERRORCALLINGCPL") & Environment.NewLine & ex.ToString, MsgBoxStyle.Exclamation)
         End Try
@@ -280,7 +280,7 @@ Public Class frmOptions
 
     Private Sub cmdPBCtrlPanelApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPBCtrlPanelApp.Click
         Try
-            Dim lRc As Integer = Shell("rundll32.exe shell32.dll,Control_RunDLL pbcpl.cpl", AppWinStyle.NormalFocus)
+            Shell("rundll32.exe shell32.dll,Control_RunDLL pbcpl.cpl", AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox(LanguageSupport.GetNLSString("ERRORCALLINGCPL") & Environment.NewLine & ex.ToString, MsgBoxStyle.Exclamation)
         End Try
