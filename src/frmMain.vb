@@ -591,11 +591,11 @@ TryAgain:
         MRUWorkspaceList = New MruList(MRUWorkspaceToolStripMenuItem)
         LoadMruList()
 
-        ' A name containing PWX anywhere, in any case, is opened as a workspace. Any other
-        ' name is opened as a single slave.
+        ' A file whose extension contains PWX, in any case, is opened as a workspace. Any
+        ' other file is opened as a single slave.
         For Each sFilePath As String In My.Application.CommandLineArgs
-            Files.SplitPath(sFilePath, sDrive, sDir, sFile, sExt, sFileName)
-            If InStr(UCase(sFileName), "PWX") Then
+            Files.SplitPath(sFilePath, sDrive, sDir, sFileName, sFile, sExt)
+            If InStr(UCase(sExt), "PWX") Then
                 If Not WorkspaceLoad(sFilePath) Then
                     MsgBox(LanguageSupport.GetNLSString("WORKSPACELOADERROR"), MsgBoxStyle.Critical)
                 End If
