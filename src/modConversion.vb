@@ -85,7 +85,7 @@ Module modConversion
         tmp = CInt("&H" & sTmp)
         ' Two's complement: "FFFE" reads as 65534 and becomes 65534 - 65536 = -2.
         If tmp > 32767 Then
-            vIn = CShort(tmp - 65535 - 1)
+            vIn = CShort(tmp - 65536)
         Else
             vIn = tmp
         End If
