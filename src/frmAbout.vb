@@ -8,7 +8,7 @@ Public NotInheritable Class frmAbout
 
 #Region "Methoden"
 
-    Private Sub AboutBox1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Eigenschaften auf Seite "Anwendung" der Entwicklungsumgebung festlegen
         '  -> "Info"-Dialog zeigt nun die korrekten Werte an
